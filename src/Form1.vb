@@ -119,7 +119,6 @@ Public Class Form1
             _StsMsg.Text = "データベースを取得します"
             _Sts.Refresh()
             _GetDB()
-            _StsMsg.Text = ""
         Catch ex As Exception
             _StsMsg.Text = "接続できませんでした"
             Debug.WriteLine(ex.ToString)
@@ -452,7 +451,7 @@ Public Class Form1
         End Try
     End Sub
 
-    Private Sub _CbBx_Svr_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _CbBx_Svr.SelectedIndexChanged
+    Private Sub _CbBx_Svr_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _CbBx_Svr.TextChanged, _CbBx_Svr.SelectedIndexChanged
         Try
             _CurSvr = _CbBx_Svr.Text
         Catch ex As Exception

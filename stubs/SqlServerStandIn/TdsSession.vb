@@ -178,7 +178,7 @@ Public Class TdsSession
                 Function(f) Path.GetFileNameWithoutExtension(f).Equals(name, StringComparison.OrdinalIgnoreCase))
             If source Is Nothing Then Return False
         End If
-        _Db = New SqliteConnection(New SqliteConnectionStringBuilder With {.DataSource = source}.ToString())
+        _Db = New SqliteConnection(New SqliteConnectionStringBuilder With {.DataSource = source, .Pooling = False}.ToString())
         _Db.Open()
         RunSql("ATTACH ':memory:' AS Information_Schema;" &
             "CREATE TABLE Information_Schema.Columns (Table_Name TEXT COLLATE NOCASE, Column_Name TEXT, Data_Type TEXT, Character_Maximum_Length INTEGER, Numeric_Precision INTEGER, Numeric_Scale INTEGER);" &
