@@ -227,8 +227,8 @@ Public Class Form1
             ' statement that produced the grid.
             _CB1 = New SqlCommandBuilder(_DA1)
             _CB1.GetUpdateCommand()
-            ' The current row's pending edit is ended first, so its changes are written too.
-            _SelDGV.BindingContext(_SelDGV.DataSource).EndCurrentEdit()
+            ' Rows still being edited are ended first, so their changes are written too.
+            For Each _Row As DataRow In _DS1.Tables("Tbl1").Rows : _Row.EndEdit() : Next
             ' Writes added, changed and deleted rows of Tbl1 back. The result is the number of
             ' rows affected.
             Dim _A As Integer = _DA1.Update(_DS1, "Tbl1")
