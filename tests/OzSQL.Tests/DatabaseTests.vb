@@ -94,9 +94,12 @@ Public Class DatabaseTests
             ChooseTable(form, "Items")
             form._B_Read.PerformClick()
             Grid(form).Rows(1).Cells("Name").Value = "Coffee"
+            ' The user moves on to the new-row line, as Enter on the last row does.
+            Grid(form).CurrentCell = Grid(form).Rows(2).Cells(0)
             form._B_Update.PerformClick()
             Assert.Equal("1行更新し2行読込みました", form._StsMsg.Text)
             Assert.Equal("Coffee", server.Scalar("Select Name From Items Where Id = 2"))
+            Assert.Equal({"abc123", "Coffee"}, Column(form, "Name"))
         End Using
     End Sub
 
