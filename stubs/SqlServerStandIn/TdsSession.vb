@@ -347,7 +347,7 @@ Public Class TdsSession
                     End Using
                 End Using
             End If
-        Catch ex As SqliteException
+        Catch ex As Exception
             WriteError(w, 50000, 16, ex.Message)
             failed = True
         End Try
