@@ -117,6 +117,11 @@ Public Class DatabaseTests
             Assert.Equal({"Select Name From Items"}, form._CbBx_Read.Items.Cast(Of String)())
             Assert.Equal({"Delete From Items"}, form._CbBx_Execute.Items.Cast(Of String)())
             Assert.True(File.Exists(StartupFile("OzSQL_Read_Items.txt")))
+            ' A list under the older name wins over the one the program writes.
+            File.WriteAllLines(StartupFile("OzSQLSQLStr_Items.txt"), {"Select Id From Items"}, Encoding.GetEncoding(932))
+            ChooseTable(form, "Notes")
+            ChooseTable(form, "Items")
+            Assert.Equal({"Select Id From Items"}, form._CbBx_Read.Items.Cast(Of String)())
         End Using
     End Sub
 
