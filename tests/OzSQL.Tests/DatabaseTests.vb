@@ -4,6 +4,7 @@ Imports Xunit
 
 ''' <summary>Jobs against the SQL Server stand-in: databases, tables, fields, read, execute, update, history.</summary>
 Public Class DatabaseTests
+    Inherits FormTest
 
     <Fact>
     Public Sub Start_WithCredentialsLoadsDatabasesAndSelectsTheRemembered()

@@ -2,6 +2,7 @@ Imports Xunit
 
 ''' <summary>Jobs on rows read from the stand-in: field choice, 全角/半角/置換, menus, tabs, status.</summary>
 Public Class GridTests
+    Inherits FormTest
 
     ''' <summary>Makes a field of the field list the current one, as a click on its row does.</summary>
     Private Shared Sub ChooseField(form As Form1, name As String)

@@ -68,17 +68,32 @@ Public NotInheritable Class StandIn
 
 End Class
 
+''' <summary>Base of the test classes: no connection or history file outlives a test.</summary>
+Public MustInherit Class FormTest
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DeleteProgramFiles()
+    End Sub
+
+End Class
+
 Public Module Ui
 
     Public Function StartupFile(name As String) As String
         Return Path.Combine(Application.StartupPath, name)
     End Function
 
-    ''' <summary>Shows Form1 as the program does, after writing OzSQLCon.txt (code page 932) from the lines given.</summary>
-    Public Function Open(ParamArray connectionLines As String()) As Form1
+    ''' <summary>Removes the connection and history files from beside the program (the test host's folder).</summary>
+    Public Sub DeleteProgramFiles()
         For Each file As String In Directory.GetFiles(Application.StartupPath, "OzSQL*.txt")
             IO.File.Delete(file)
         Next
+    End Sub
+
+    ''' <summary>Shows Form1 as the program does, after writing OzSQLCon.txt (code page 932) from the lines given.</summary>
+    Public Function Open(ParamArray connectionLines As String()) As Form1
+        DeleteProgramFiles()
         If connectionLines.Length > 0 Then IO.File.WriteAllLines(StartupFile("OzSQLCon.txt"), connectionLines, Encoding.GetEncoding(932))
         Dim form As New Form1
         form.Show()

@@ -3,6 +3,7 @@ Imports Xunit
 
 ''' <summary>Jobs that need no server: start, discovery, authentication choice, the connect check, fold.</summary>
 Public Class StartTests
+    Inherits FormTest
 
     <Fact>
     Public Sub Start_FillsBoxesFromTheConnectionFile()
