@@ -13,6 +13,14 @@ dotnet build stubs/SqlServerStandIn/SqlServerStandIn.vbproj -v q -nologo
 dotnet stubs/SqlServerStandIn/bin/Debug/net10.0/SqlServerStandIn.dll --data "$data" --user "$user" --password "$password" --port "$port" &
 standin=$!
 trap 'kill $standin 2>/dev/null' EXIT
+# Server discovery (stubs/SqlDataSourceEnumerator.vb) broadcasts on this machine, where the stand-in answers.
+export OZSQL_BROADCAST=127.255.255.255
+# Win認証: gss-ntlmssp signs this user in from an NTLM user file (DOMAIN:user:password) outside the
+# tree; the stand-in takes any integrated login as signed in.
+if [ -z "$NTLM_USER_FILE" ]; then
+  export NTLM_USER_FILE=${TMPDIR:-/tmp}/ozsql-ntlm-$(id -un)
+  echo "WORKGROUP:$(id -un):OzSQL-stand-in" > "$NTLM_USER_FILE"
+fi
 # The connection file beside the program (five lines, code page 932), written once.
 bin=src/bin/Debug/net48
 if [ ! -e $bin/OzSQLCon.txt ] && [ ! -e $bin/OzSQL_Con.txt ]; then

@@ -1107,6 +1107,9 @@ Public Class Form1
 
     Sub _CbBx_Svr_Chg(ByVal _Str As String)
         Try
+            ' Mono's ComboBox keeps its selected item when the text is set to one not listed, and
+            ' then ignores a choice of that item: the selection follows the text first.
+            If _Str <> "" Then _CbBx_Svr.SelectedIndex = _CbBx_Svr.FindStringExact(_Str)
             If _Str <> "" Then _CbBx_Svr.Text = _Str
         Catch ex As Exception
             Debug.WriteLine(ex.ToString)

@@ -2,7 +2,8 @@
 ' (prelogin, login7, SQL batch, RPC sp_executesql, attention), runs their SQL on the SQLite file of
 ' the login's database and answers with the tokens of what SQLite computed. The catalogs the
 ' program reads (sysdatabases, SysObjects, Information_Schema.Columns) are computed from the data
-' folder and the SQLite schema for each statement that names them.
+' folder and the SQLite schema for each statement that names them. It is also the plain stand-in
+' for the Windows sign-in: an integrated (SSPI) login is taken as signed in, unchecked.
 Imports System.Data
 Imports System.Globalization
 Imports System.IO
@@ -129,8 +130,10 @@ Public Class TdsSession
         Dim integrated As Boolean = (data(25) And &H80) <> 0
 
         Dim w As New BinaryWriter(New MemoryStream)
-        If integrated OrElse Not String.Equals(user, _User, StringComparison.OrdinalIgnoreCase) _
-                OrElse Encoding.Unicode.GetString(password) <> _Password Then
+        ' The plain stand-in for the Windows sign-in: an integrated login is taken as signed in
+        ' (its SSPI token is not checked); a SQL login must be the one given at start.
+        If Not integrated AndAlso (Not String.Equals(user, _User, StringComparison.OrdinalIgnoreCase) _
+                OrElse Encoding.Unicode.GetString(password) <> _Password) Then
             WriteError(w, 18456, 14, "Login failed for user '" & user & "'.")
             WriteDone(w, &HFD, 2, 0, 0)
         ElseIf Not OpenDatabase(database) Then
