@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text
 Imports Xunit
 
-''' <summary>Jobs against the SQL Server stand-in: databases, tables, fields, read, execute, update, history.</summary>
+''' <summary>Jobs against the SQL Server stand-in: discovery, Win認証, databases, tables, fields, read, execute, update, history.</summary>
 Public Class DatabaseTests
     Inherits FormTest
 
@@ -30,6 +30,44 @@ Public Class DatabaseTests
             Assert.Equal({"archive", "shop"}, form._CbBx_DB.Items.Cast(Of String)())
             Assert.Equal(server.Server, File.ReadAllLines(StartupFile("OzSQL_Con.txt"), Encoding.GetEncoding(932))(0))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Discovery_ListsTheStandInToChooseAndConnect()
+        ' No password, so only discovery runs at start; the remembered server stays shown.
+        Using server As New StandIn, form As Form1 = Open("dbhost", "sql", StandIn.User)
+            ' The stand-in on 127.0.0.1,<port> answers as the instance STANDIN<port>.
+            Dim listed As String = "127.0.0.1\STANDIN" & server.Server.Split(","c)(1)
+            Assert.Contains(listed, form._CbBx_Svr.Items.Cast(Of String)())
+            Assert.Equal("dbhost", form._CbBx_Svr.Text)
+            form._CbBx_Svr.SelectedItem = listed
+            Assert.Equal(listed, form._CbBx_Svr.Text)
+            form._TB_Pass.Text = StandIn.Password
+            form._B_Connect.PerformClick()
+            Assert.Equal({"archive", "shop"}, form._CbBx_DB.Items.Cast(Of String)())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WindowsAuthentication_ConnectsAndReads()
+        ' gss-ntlmssp signs the client in from this file; the stand-in takes the integrated login.
+        Dim users As String = Path.GetTempFileName()
+        File.WriteAllText(users, "WORKGROUP:" & Environment.UserName & ":any" & vbLf)
+        Environment.SetEnvironmentVariable("NTLM_USER_FILE", users)
+        Try
+            Using server As New StandIn, form As Form1 = Open()
+                form._CbBx_Svr.Text = server.Server
+                form._RB_Win.PerformClick()
+                form._B_Connect.PerformClick()
+                Assert.Equal({"archive", "shop"}, form._CbBx_DB.Items.Cast(Of String)())
+                form._CbBx_DB.SelectedItem = "shop"
+                ChooseTable(form, "Items")
+                form._B_Read.PerformClick()
+                Assert.Equal("2行読込みました", form._StsMsg.Text)
+            End Using
+        Finally
+            File.Delete(users)
+        End Try
     End Sub
 
     <Fact>

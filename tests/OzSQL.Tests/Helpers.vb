@@ -94,6 +94,8 @@ Public Module Ui
     ''' <summary>Shows Form1 as the program does, after writing OzSQLCon.txt (code page 932) from the lines given.</summary>
     Public Function Open(ParamArray connectionLines As String()) As Form1
         DeleteProgramFiles()
+        ' Server discovery broadcasts on this machine only.
+        Environment.SetEnvironmentVariable("OZSQL_BROADCAST", "127.255.255.255")
         If connectionLines.Length > 0 Then IO.File.WriteAllLines(StartupFile("OzSQLCon.txt"), connectionLines, Encoding.GetEncoding(932))
         Dim form As New Form1
         form.Show()

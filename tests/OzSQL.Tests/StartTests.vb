@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Jobs that need no server: start, discovery, authentication choice, the connect check, fold.</summary>
+''' <summary>Jobs that need no server: start, authentication choice, the connect check, fold.</summary>
 Public Class StartTests
     Inherits FormTest
 
@@ -10,9 +10,7 @@ Public Class StartTests
         ' No password, so no server is asked.
         Using form As Form1 = Open("dbhost", "sql", "user1", "", "db1")
             Assert.Matches("^OzSQL Ver \d+\.\d+\.\d+$", form.Text)
-            ' Discovery throws under Mono; its catch path leaves the remembered server alone.
             Assert.Equal("dbhost", form._CbBx_Svr.Text)
-            Assert.Empty(form._CbBx_Svr.Items)
             Assert.True(form._RB_SQL.Checked)
             Assert.Equal("user1", form._TB_Usr.Text)
             Assert.True(form._TB_Usr.Enabled)
