@@ -66,6 +66,7 @@ Public Class DatabaseTests
                 Assert.Equal("2行読込みました", form._StsMsg.Text)
             End Using
         Finally
+            Environment.SetEnvironmentVariable("NTLM_USER_FILE", Nothing)
             File.Delete(users)
         End Try
     End Sub
