@@ -97,7 +97,7 @@ Public Class Form1
             ' DoWork runs on a worker thread, so control updates go through Invoke.
             Invoke(New _StrDelegate(AddressOf _StsMsg_Chg), New Object() {"SQLServerのインスタンス取得中"})
             _GetInst()
-            _StsMsg.Text = ""
+            Invoke(New _StrDelegate(AddressOf _StsMsg_Chg), New Object() {""})
         Catch ex As Exception
             Debug.WriteLine(ex.ToString)
         End Try
@@ -138,14 +138,13 @@ Public Class Form1
                 _ConStr = "Data Source=" & _CurSvr & _
                      ";Integrated Security=SSPI;Database=" & _CurDB
             Else
-                _ConStr = "Data Source=" & _CurSvr & _
-                     ";User ID=" & _CurUsr & _
-                     ";Password=" & _CurPass & _
-                     ";Database=" & _CurDB
+                ' The builder quotes values, so a ; or = in the password keeps its meaning.
+                _ConStr = (New SqlConnectionStringBuilder With {.DataSource = _CurSvr, .UserID = _CurUsr, .Password = _CurPass, .InitialCatalog = _CurDB}).ConnectionString
             End If
 
-            ' Each read opens a new connection, and _Cmd1 keeps it. Execute and Update run on it,
-            ' so they need a prior read.
+            ' Each read closes the last read's connection and opens a new one, which _Cmd1 keeps.
+            ' Execute and Update run on it, so they need a prior read.
+            If Not _Cn1 Is Nothing Then _Cn1.Dispose()
             _Cn1 = New System.Data.SqlClient.SqlConnection(_ConStr)
             _Cn1.Open()
 
@@ -271,8 +270,9 @@ Public Class Form1
 
             For _Idx As Integer = 0 To _SelDGV.Rows.Count - 1
 
-                ' StrConv Narrow turns full-width characters into half-width ones.
-                _SelDGV.Rows(_Idx).Cells(_TgtFld).Value = StrConv(_SelDGV.Rows(_Idx).Cells(_TgtFld).Value, VbStrConv.Narrow)
+                ' StrConv Narrow turns full-width characters into half-width ones. A null value or
+                ' the new-row line holds no string and is left as it is.
+                If TypeOf _SelDGV.Rows(_Idx).Cells(_TgtFld).Value Is String Then _SelDGV.Rows(_Idx).Cells(_TgtFld).Value = StrConv(_SelDGV.Rows(_Idx).Cells(_TgtFld).Value, VbStrConv.Narrow)
 
                 ' Percent of rows done: with 5 rows, _Idx 0 to 4 gives 0, 25, 50, 75 and 100.
                 _Prg.Value = (_Idx / (_SelDGV.Rows.Count - 1)) * 100
@@ -294,8 +294,9 @@ Public Class Form1
 
             For _Idx As Integer = 0 To _SelDGV.Rows.Count - 1
 
-                ' StrConv Wide turns half-width characters into full-width ones.
-                _SelDGV.Rows(_Idx).Cells(_TgtFld).Value = StrConv(_SelDGV.Rows(_Idx).Cells(_TgtFld).Value, VbStrConv.Wide)
+                ' StrConv Wide turns half-width characters into full-width ones; as above, only
+                ' string values.
+                If TypeOf _SelDGV.Rows(_Idx).Cells(_TgtFld).Value Is String Then _SelDGV.Rows(_Idx).Cells(_TgtFld).Value = StrConv(_SelDGV.Rows(_Idx).Cells(_TgtFld).Value, VbStrConv.Wide)
 
                 _Prg.Value = (_Idx / (_SelDGV.Rows.Count - 1)) * 100
 
@@ -322,6 +323,9 @@ Public Class Form1
             _BefVal = _TB_Mod.Text
 
             For _Idx As Integer = 0 To _SelDGV.Rows.Count - 2
+
+                ' A null value is left as it is.
+                If IsDBNull(_SelDGV.Rows(_Idx).Cells(_TgtFld).Value) Then Continue For
 
                 ' With an empty search text, %value% in the replacement works as a template around
                 ' the current value. For example, "[%value%]" turns "abc" into "[abc]".
@@ -601,10 +605,7 @@ Public Class Form1
                 _ConStr = "Data Source=" & _CurSvr & _
                      ";Integrated Security=SSPI;Database=" & _CurDB
             Else
-                _ConStr = "Data Source=" & _CurSvr & _
-                     ";User ID=" & _CurUsr & _
-                     ";Password=" & _CurPass & _
-                     ";Database=" & _CurDB
+                _ConStr = (New SqlConnectionStringBuilder With {.DataSource = _CurSvr, .UserID = _CurUsr, .Password = _CurPass, .InitialCatalog = _CurDB}).ConnectionString
             End If
 
             Using _CN As New SqlConnection(_ConStr)
@@ -799,6 +800,7 @@ Public Class Form1
     Private Sub _TB_Pass_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _TB_Pass.TextChanged
         Try
             _CurPass = Trim(_TB_Pass.Text)
+            _Pass = _TB_Pass.Text
         Catch ex As Exception
             Debug.WriteLine(ex.ToString)
         End Try
@@ -850,8 +852,7 @@ Public Class Form1
                                 _TB_Usr.Text = _StrLn
                                 _CurUsr = _StrLn
                             Case 4
-                                ' _Pass is set only here, and _ConOut writes _Pass. So the saved
-                                ' password is the one read at startup, not the text box content.
+                                ' _ConOut writes _Pass, which follows the text box from here on.
                                 _Pass = _StrLn
                                 _TB_Pass.Text = _StrLn
                                 _CurPass = _StrLn
@@ -970,7 +971,7 @@ Public Class Form1
 
             ' SQL authentication without both user and password stops here, before any database
             ' list is requested.
-            If Not _RB_Win.Checked AndAlso (_TB_Usr.Text = "" OrElse _TB_Pass.Text = "") Then Exit Sub
+            If Not _RB_Win.Checked AndAlso (_CurUsr = "" OrElse _CurPass = "") Then Exit Sub
 
 
             Invoke(New _StrDelegate(AddressOf _StsMsg_Chg), New Object() {"データベースを取得します"})
@@ -1001,9 +1002,7 @@ Public Class Form1
                 _ConStr = "Data Source=" & _CurSvr & _
                      ";Integrated Security=SSPI"
             Else
-                _ConStr = "Data Source=" & _CurSvr & _
-                     ";User ID=" & _CurUsr & _
-                     ";Password=" & _CurPass
+                _ConStr = (New SqlConnectionStringBuilder With {.DataSource = _CurSvr, .UserID = _CurUsr, .Password = _CurPass}).ConnectionString
 
             End If
 
@@ -1062,10 +1061,7 @@ Public Class Form1
                 _ConStr = "Data Source=" & _CurSvr & _
                      ";Integrated Security=SSPI;Database=" & _CurDB
             Else
-                _ConStr = "Data Source=" & _CurSvr & _
-                     ";User ID=" & _CurUsr & _
-                     ";Password=" & _CurPass & _
-                     ";Database=" & _CurDB
+                _ConStr = (New SqlConnectionStringBuilder With {.DataSource = _CurSvr, .UserID = _CurUsr, .Password = _CurPass, .InitialCatalog = _CurDB}).ConnectionString
             End If
 
             Using _CN As New SqlConnection(_ConStr)

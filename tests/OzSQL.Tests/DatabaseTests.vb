@@ -17,7 +17,8 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub Connect_ListsDatabasesOrShowsTheFailure()
-        Using server As New StandIn, form As Form1 = Open()
+        ' The server is typed over a remembered one, not chosen from the list.
+        Using server As New StandIn, form As Form1 = Open("dbhost", "SQL")
             form._CbBx_Svr.Text = server.Server
             form._TB_Usr.Text = StandIn.User
             form._TB_Pass.Text = "wrong"

@@ -10,7 +10,9 @@ Public Class GridTests
         Application.DoEvents()
     End Sub
 
-    Private Shared Function ReadItems(server As StandIn) As Form1
+    ''' <summary>Reads Items with a row of a null Name first (Id 0) when nullName is set.</summary>
+    Private Shared Function ReadItems(server As StandIn, Optional nullName As Boolean = False) As Form1
+        If nullName Then server.Run("shop", "INSERT INTO Items (Id, Name, Qty) VALUES (0, NULL, 1)")
         Dim form As Form1 = server.OpenForm()
         ChooseTable(form, "Items")
         form._B_Read.PerformClick()
@@ -32,33 +34,37 @@ Public Class GridTests
 
     <Fact>
     Public Sub WideAndNarrow_ConvertEveryRowAndUpdateWritesThem()
-        Using server As New StandIn, form As Form1 = ReadItems(server)
+        Using server As New StandIn, form As Form1 = ReadItems(server, nullName:=True)
             ChooseField(form, "Name")
             form._B_ToZen.PerformClick()
-            Assert.Equal({"ａｂｃ１２３", "Ｔｅａ"}, Column(form, "Name"))
+            Assert.Equal({Nothing, "ａｂｃ１２３", "Ｔｅａ"}, Column(form, "Name"))
+            Assert.Equal("", form._StsMsg.Text)
+            Assert.Equal(0, form._Prg.Value)
             form._B_Update.PerformClick()
             Assert.Equal("ａｂｃ１２３", server.Scalar("Select Name From Items Where Id = 1"))
             form._B_ToHan.PerformClick()
-            Assert.Equal({"abc123", "Tea"}, Column(form, "Name"))
+            Assert.Equal({Nothing, "abc123", "Tea"}, Column(form, "Name"))
+            Assert.Equal("", form._StsMsg.Text)
         End Using
     End Sub
 
     <Fact>
     Public Sub Replace_ReplacesWrapsOrLeavesAlone()
-        Using server As New StandIn, form As Form1 = ReadItems(server)
+        Using server As New StandIn, form As Form1 = ReadItems(server, nullName:=True)
             ChooseField(form, "Name")
             form._TB_Org.Text = "abc"
             form._TB_Mod.Text = "xyz"
             form._B_Replace.PerformClick()
-            Assert.Equal({"xyz123", "Tea"}, Column(form, "Name"))
+            Assert.Equal({Nothing, "xyz123", "Tea"}, Column(form, "Name"))
+            Assert.Equal("", form._StsMsg.Text)
             form._TB_Org.Text = ""
             form._TB_Mod.Text = "[%value%]"
             form._B_Replace.PerformClick()
-            Assert.Equal({"[xyz123]", "[Tea]"}, Column(form, "Name"))
+            Assert.Equal({Nothing, "[xyz123]", "[Tea]"}, Column(form, "Name"))
             form._TB_Org.Text = "["
             form._TB_Mod.Text = ""
             form._B_Replace.PerformClick()
-            Assert.Equal({"[xyz123]", "[Tea]"}, Column(form, "Name"))
+            Assert.Equal({Nothing, "[xyz123]", "[Tea]"}, Column(form, "Name"))
         End Using
     End Sub
 

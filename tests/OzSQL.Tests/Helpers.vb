@@ -124,8 +124,9 @@ Public Module Ui
         Return CType(form._TC.SelectedTab.Controls(0), DataGridView)
     End Function
 
+    ''' <summary>The column's values without the new-row line; Nothing for a null value.</summary>
     Public Function Column(form As Form1, name As String) As String()
-        Return Grid(form).Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(name).Value)).ToArray()
+        Return Grid(form).Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) If(IsDBNull(r.Cells(name).Value), Nothing, CStr(r.Cells(name).Value))).ToArray()
     End Function
 
     ''' <summary>Raises a control event through its protected On... method, as Windows does.</summary>
