@@ -119,9 +119,7 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub Execute_RunsTheStatementAndReloads()
-        Using server As New StandIn, form As Form1 = server.OpenForm()
-            ChooseTable(form, "Items")
-            form._B_Read.PerformClick()
+        Using server As New StandIn, form As Form1 = ReadItems(server)
             form._CbBx_Execute.Text = "Update Items Set Qty = Qty + 1"
             form._B_Execute.PerformClick()
             Assert.Equal("2行処理されました", form._StsMsg.Text)
@@ -131,9 +129,7 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub Update_WritesAnEditedCellToTheDatabase()
-        Using server As New StandIn, form As Form1 = server.OpenForm()
-            ChooseTable(form, "Items")
-            form._B_Read.PerformClick()
+        Using server As New StandIn, form As Form1 = ReadItems(server)
             Grid(form).Rows(1).Cells("Name").Value = "Coffee"
             ' The user moves on to the new-row line, as Enter on the last row does.
             Grid(form).CurrentCell = Grid(form).Rows(2).Cells(0)

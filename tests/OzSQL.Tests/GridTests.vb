@@ -10,15 +10,6 @@ Public Class GridTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Reads Items with a row of a null Name first (Id 0) when nullName is set.</summary>
-    Private Shared Function ReadItems(server As StandIn, Optional nullName As Boolean = False) As Form1
-        If nullName Then server.Run("shop", "INSERT INTO Items (Id, Name, Qty) VALUES (0, NULL, 1)")
-        Dim form As Form1 = server.OpenForm()
-        ChooseTable(form, "Items")
-        form._B_Read.PerformClick()
-        Return form
-    End Function
-
     <Fact>
     Public Sub FieldChoice_OpensConversionForTextFieldsOnly()
         Using server As New StandIn, form As Form1 = server.OpenForm()

@@ -119,6 +119,15 @@ Public Module Ui
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Form1 on the stand-in with Items read; nullName first adds a row (Id 0) whose Name is null.</summary>
+    Public Function ReadItems(server As StandIn, Optional nullName As Boolean = False) As Form1
+        If nullName Then server.Run("shop", "INSERT INTO Items (Id, Name, Qty) VALUES (0, NULL, 1)")
+        Dim form As Form1 = server.OpenForm()
+        ChooseTable(form, "Items")
+        form._B_Read.PerformClick()
+        Return form
+    End Function
+
     ''' <summary>The grid of the selected table tab.</summary>
     Public Function Grid(form As Form1) As DataGridView
         Return CType(form._TC.SelectedTab.Controls(0), DataGridView)
