@@ -68,8 +68,6 @@ Public Class Form1
             Me.Text = _Ver
             _DGV_Fld.AutoGenerateColumns = True
             _DGV_00.AutoGenerateColumns = True
-            _DGV_Fld.AutoGenerateColumns = True
-            _DGV_00.AutoGenerateColumns = True
             _ConRead()
             ' _ConRead must run first, because _GetInst on the worker reads _LastSvr to reselect
             ' the remembered server.
@@ -230,7 +228,7 @@ Public Class Form1
             For Each _Row As DataRow In _DS1.Tables("Tbl1").Rows : _Row.EndEdit() : Next
             ' Writes added, changed and deleted rows of Tbl1 back. The result is the number of
             ' rows affected.
-            Dim _A As Integer = _DA1.Update(_DS1, "Tbl1")
+            Dim _iUpd As Integer = _DA1.Update(_DS1, "Tbl1")
 
             _Cmd1.CommandText = _CbBx_Read.Text
             _DS1 = New DataSet("Tbl1")
@@ -241,7 +239,7 @@ Public Class Form1
             _SelDGV.DataSource = _DS1.Tables("Tbl1")
 
             Dim _iRows As Integer = _DS1.Tables("Tbl1").Rows.Count
-            _StsMsg.Text = _A.ToString & "行更新し" & _iRows.ToString & "行読込みました"
+            _StsMsg.Text = _iUpd.ToString & "行更新し" & _iRows.ToString & "行読込みました"
 
         Catch ex As Exception
             _StsMsg.Text = ex.ToString
@@ -318,9 +316,9 @@ Public Class Form1
             _StsMsg.Text = "指定変換を開始します"
             _Sts.Refresh()
 
-            Dim _BefVal, _SftVal, _AftVal As String
+            Dim _ModVal, _PreVal, _AftVal As String
 
-            _BefVal = _TB_Mod.Text
+            _ModVal = _TB_Mod.Text
 
             For _Idx As Integer = 0 To _SelDGV.Rows.Count - 2
 
@@ -329,23 +327,23 @@ Public Class Form1
 
                 ' With an empty search text, %value% in the replacement works as a template around
                 ' the current value. For example, "[%value%]" turns "abc" into "[abc]".
-                If _TB_Org.Text = "" AndAlso _BefVal.ToLower.Contains("%value%") Then
-                    If _BefVal.ToLower.IndexOf("%value%") = 0 Then
-                        _SftVal = ""
+                If _TB_Org.Text = "" AndAlso _ModVal.ToLower.Contains("%value%") Then
+                    If _ModVal.ToLower.IndexOf("%value%") = 0 Then
+                        _PreVal = ""
                     Else
-                        _SftVal = _BefVal.Substring(0, _BefVal.IndexOf("%value%"))
+                        _PreVal = _ModVal.Substring(0, _ModVal.IndexOf("%value%"))
                     End If
 
                     ' 7 is the length of "%value%". For "pre%value%" the index is 3 and the length
                     ' 10, so nothing follows and _AftVal stays empty.
-                    If _BefVal.Length > _BefVal.IndexOf("%value%") + 7 Then
-                        _AftVal = _BefVal.Substring(_BefVal.IndexOf("%value%") + 7)
+                    If _ModVal.Length > _ModVal.IndexOf("%value%") + 7 Then
+                        _AftVal = _ModVal.Substring(_ModVal.IndexOf("%value%") + 7)
                     Else
                         _AftVal = ""
                     End If
 
                     _SelDGV.Rows(_Idx).Cells(_TgtFld).Value = _
-                    _SftVal & CStr(_SelDGV.Rows(_Idx).Cells(_TgtFld).Value) & _AftVal
+                    _PreVal & CStr(_SelDGV.Rows(_Idx).Cells(_TgtFld).Value) & _AftVal
                 Else
                     ' Every occurrence of the search text is replaced. An empty search text
                     ' without %value% makes String.Replace throw, and the catch ends the loop.
@@ -493,9 +491,7 @@ Public Class Form1
                     ' Code page 932 matches the reader in _LB_Tbl_SelectedIndexChanged, and the
                     ' two must change together. The whole list is rewritten each time a new
                     ' statement is added.
-                    Dim _SW As New StreamWriter(Application.StartupPath & "\OzSQL_Read_" & _SelTbl & ".txt", False, System.Text.Encoding.GetEncoding(932) _
-                    )
-                    Using _SW
+                    Using _SW As New StreamWriter(Application.StartupPath & "\OzSQL_Read_" & _SelTbl & ".txt", False, System.Text.Encoding.GetEncoding(932))
 
                         For Each _WkStr In _CbBx_Read.Items
                             _SW.WriteLine(_WkStr)
@@ -516,9 +512,7 @@ Public Class Form1
 
                 _CbBx_Execute.Items.Add(_CbBx_Execute.Text)
                 If _SelTbl <> "" Then
-                    Dim _SW As New StreamWriter(Application.StartupPath & "\OzSQL_Upd_" & _SelTbl & ".txt", False, System.Text.Encoding.GetEncoding(932) _
-                    )
-                    Using _SW
+                    Using _SW As New StreamWriter(Application.StartupPath & "\OzSQL_Upd_" & _SelTbl & ".txt", False, System.Text.Encoding.GetEncoding(932))
 
                         For Each _WkStr In _CbBx_Execute.Items
                             _SW.WriteLine(_WkStr)
@@ -557,7 +551,7 @@ Public Class Form1
                 _SelDGV = DirectCast(_TabPage.Controls(0), OzDGV.OzDGV)
                 _TC.SelectedTab = _TabPage
                 _B_Execute.Enabled = True
-                If CBool(_Tbls(_SelTbl)) Then _B_Update.Enabled = True
+                If _Tbls(_SelTbl) Then _B_Update.Enabled = True
 
             Else
                 ' The first table opened replaces the designer's placeholder tab.
@@ -653,10 +647,7 @@ Public Class Form1
                     Do While _SR.Peek() >= 0 ' 全ての行が読み込まれるまで繰り返す
                         ' Lines are trimmed and blank ones skipped.
                         _StrLn = Trim(_SR.ReadLine())
-                        If _StrLn <> "" Then
-                            If _StrLn <> "" Then _CbBx_Read.Items.Add(_StrLn)
-
-                        End If
+                        If _StrLn <> "" Then _CbBx_Read.Items.Add(_StrLn)
                     Loop
                 End Using
             End If
@@ -680,10 +671,7 @@ Public Class Form1
                 Using _SR As New StreamReader(_FileNm, System.Text.Encoding.GetEncoding(932))
                     Do While _SR.Peek() >= 0 ' 全ての行が読み込まれるまで繰り返す
                         _StrLn = Trim(_SR.ReadLine())
-                        If _StrLn <> "" Then
-                            If _StrLn <> "" Then _CbBx_Execute.Items.Add(_StrLn)
-
-                        End If
+                        If _StrLn <> "" Then _CbBx_Execute.Items.Add(_StrLn)
                     Loop
                 End Using
             End If
@@ -815,7 +803,7 @@ Public Class Form1
 
         Try
 
-            Dim Cnt As New Integer
+            Dim Cnt As Integer
 
             Dim _StrLn As String
 
@@ -892,8 +880,7 @@ Public Class Form1
     Private Sub _ConOut()
         Try
 
-            Using _SW As New StreamWriter(Application.StartupPath & "\OzSQL_Con.txt", False, System.Text.Encoding.GetEncoding(932) _
-           )
+            Using _SW As New StreamWriter(Application.StartupPath & "\OzSQL_Con.txt", False, System.Text.Encoding.GetEncoding(932))
                 _SW.WriteLine(_CbBx_Svr.Text)
                 If _RB_Win.Checked Then
                     _SW.WriteLine("Win")
@@ -923,7 +910,7 @@ Public Class Form1
             'SQL Server Browserサービスを有効にする必要がある
 
             'SQL Serverのインスタンスを検索するクラスのインスタンス
-            Dim _SQLInst As SqlDataSourceEnumerator =  SqlDataSourceEnumerator.Instance
+            Dim _SQLInst As SqlDataSourceEnumerator = SqlDataSourceEnumerator.Instance
 
             'SQL Serverのインスタンスを検索し、取得する
             Dim _DT As System.Data.DataTable = _SQLInst.GetDataSources()
@@ -1015,8 +1002,7 @@ Public Class Form1
                     ' The four system databases are left out, and the rest are sorted by name.
                     _CmdStr1 = "Select Name From sysdatabases Where Name <> 'master' And Name <> 'tempdb' And Name <> 'model' And Name <> 'msdb' Order By Name"
                     _CMD.CommandText = _CmdStr1
-                    Dim _DR1 As SqlDataReader = _CMD.ExecuteReader()
-                    Using _DR1
+                    Using _DR1 As SqlDataReader = _CMD.ExecuteReader()
                         Do While _DR1.Read
                             With _DR1
                                 Invoke(New _StrDelegate(AddressOf _CbBx_DB_Add), _
@@ -1070,8 +1056,7 @@ Public Class Form1
                     _CMD.Connection = _CN
                     _CmdStr2 = "Select Name From SysObjects Where Name Not Like 'sys%' And( XType='u' Or XType='v') Order By Name"
                     _CMD.CommandText = _CmdStr2
-                    Dim _DR1 As SqlDataReader = _CMD.ExecuteReader()
-                    Using _DR1
+                    Using _DR1 As SqlDataReader = _CMD.ExecuteReader()
 
                         Do While _DR1.Read
                             With _DR1
