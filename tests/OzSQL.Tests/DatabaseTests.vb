@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text
 Imports Xunit
 
-''' <summary>Jobs against the SQL Server stand-in: discovery, Win認証, databases, tables, fields, read, execute, update, history.</summary>
+''' <summary>Tests against the SQL Server stand-in: discovery, Win認証, databases, tables, fields, read, execute, update, history.</summary>
 Public Class DatabaseTests
     Inherits FormTest
 

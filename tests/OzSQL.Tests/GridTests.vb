@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Jobs on rows read from the stand-in: field choice, 全角/半角/置換, menus, tabs, status.</summary>
+''' <summary>Tests on rows read from the stand-in: field choice, 全角/半角/置換, menus, tabs, status.</summary>
 Public Class GridTests
     Inherits FormTest
 

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Jobs that need no server: start, authentication choice, the connect check, fold.</summary>
+''' <summary>Tests that need no server: start, authentication choice, the connect check, fold.</summary>
 Public Class StartTests
     Inherits FormTest
 
